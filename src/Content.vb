@@ -28,6 +28,7 @@ Public Class Content
     Private pag_actual As Integer = 0
     Private imagem As Bitmap = Nothing
     Dim soundStream As IntPtr = IntPtr.Zero
+    Private pData As GCHandle
 
     'Construtor
     Public Sub New(ByRef pai As Form, ByRef appath As String, ByRef content As ArrayList, ByRef directoria As String, ByRef titulo As String, ByRef mensagens As ArrayList)
@@ -141,6 +142,8 @@ Public Class Content
         ' The sound name is appended directly, so the route folder path must end in a separator.
         soundStream = fmod_getStream(c_directoria & s_som)
         soundHandle = fmod_Open(soundStream, 256, 0, 0)
+        ' The path stays pinned until the sound library has opened it.
+        If pData.IsAllocated Then pData.Free()
         fmod_Play(0, soundHandle)
     End Sub
 
@@ -183,7 +186,7 @@ Public Class Content
         = System.Text.Encoding.Default.GetBytes(filename & ChrW(0))
 
         ' pin byte[] in memory
-        Dim pData As GCHandle _
+        pData _
         = GCHandle.Alloc(dataArray, GCHandleType.Pinned)
 
         ' Get System.IntPtr to array in memory
@@ -196,8 +199,6 @@ Public Class Content
         Else
             returnValue = pData.AddrOfPinnedObject()
         End If
-
-        If pData.IsAllocated Then pData.Free()
 
         fmod_getStream = returnValue
     End Function
@@ -238,18 +239,21 @@ Public Class Content
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Dim aumentar As Integer
         volume_actual(IntPtr.Zero, aumentar)
+        ' The low word holds the left channel and the high word the right; both get the left's level.
+        aumentar = aumentar And &HFFFF
         If aumentar < 65535 Then
-            aumentar += 13107
-            volume_alterado(IntPtr.Zero, aumentar)
+            aumentar = Math.Min(aumentar + 13107, 65535)
+            volume_alterado(IntPtr.Zero, aumentar Or (aumentar << 16))
         End If
     End Sub
     Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
         Dim diminuir As Integer
         volume_actual(IntPtr.Zero, diminuir)
-        ' Lowers in the same 13107 steps, only while the volume is above zero.
+        diminuir = diminuir And &HFFFF
+        ' Lowers in the same 13107 steps, only while the volume is above zero, and stops at zero.
         If diminuir > 0 Then
-            diminuir -= 13107
-            volume_alterado(IntPtr.Zero, diminuir)
+            diminuir = Math.Max(diminuir - 13107, 0)
+            volume_alterado(IntPtr.Zero, diminuir Or (diminuir << 16))
         End If
     End Sub
 

@@ -84,6 +84,7 @@ Public Class Mapa
                 ' here.
                 mapa.Dispose()
             End If
+            If grafico IsNot Nothing Then grafico.Dispose()
 
             mapa = New Bitmap(m_nomedomapa)
 

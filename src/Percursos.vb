@@ -57,16 +57,21 @@ Public Class Percursos
 
             If File.Exists(FName) Then
                 Try
-                    fs = New FileStream(FName, FileMode.Open)
+                    fs = New FileStream(FName, FileMode.Open, FileAccess.Read)
                 Catch ex As Exception
-
+                    ' A route file that cannot be opened is skipped.
+                    Continue For
                 End Try
 
 
                 xmlDoc = New Xml.XmlDocument
                 ' Stops the loader from fetching external DTDs or entities named in the file.
                 xmlDoc.XmlResolver = Nothing
-                xmlDoc.Load(fs)
+                Try
+                    xmlDoc.Load(fs)
+                Finally
+                    fs.Close()
+                End Try
                 raiz = xmlDoc.DocumentElement()
                 For I = 0 To raiz.ChildNodes.Count - 1
                     xNode = raiz.ChildNodes(I)
@@ -78,7 +83,6 @@ Public Class Percursos
                         p_percurso.Add(xNodeInfo.InnerText.ToString)
                     Next
                 Next
-                fs.Close()
             End If
         Next
         Return True

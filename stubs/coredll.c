@@ -1,9 +1,9 @@
 /* Stand-in for coredll.dll, the pocket device's system library: only the two volume functions that
-   Content declares. The volume is kept here, starting full, and each new value is printed to
-   standard error. */
+   Content declares. The volume is kept here, starting full on both channels (left in the low word,
+   right in the high), and each new value is printed to standard error. */
 #include <stdio.h>
 
-static unsigned int volume = 65535;
+static unsigned int volume = 0xFFFFFFFF;
 
 int waveOutGetVolume(void *hwo, unsigned int *pdwVolume)
 {

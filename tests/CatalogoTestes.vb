@@ -27,6 +27,12 @@ Public Class CatalogoTestes
         Assert.Equal("a_en.png", percursos.LinkMapa())
         Assert.Null(percursos.Directoria("English", "Rota B"))
         Assert.False(New Percursos(Path.Combine(pasta, "nada")).Ler())
+        ' A route file that another reader holds open, sharing it only for reading, is still read.
+        Using New FileStream(Path.Combine(pasta, "b", "percurso.xml"), FileMode.Open, FileAccess.Read, FileShare.Read)
+            Dim partilhados As New Percursos(pasta)
+            Assert.True(partilhados.Ler())
+            Assert.Contains("Rota B", partilhados.Percurso("Português").Cast(Of String)())
+        End Using
         Directory.Delete(pasta, True)
     End Sub
 

@@ -60,6 +60,14 @@ Public Class ContentTestes
         Assert.Equal(String.Format("fmodce: open {0}1.wav|fmodce: play {0}1.wav|fmodce: stop {0}1.wav|fmodce: open {0}1.wav|fmodce: play {0}1.wav|" &
                                    "fmodce: stop {0}1.wav|fmodce: open {0}2.wav|fmodce: play {0}2.wav|fmodce: stop {0}2.wav|", som),
                      saida.Replace(vbLf, "|"))
+        ' The path handed to the sound library stays where it is until the library has opened it. The
+        ' address is kept boxed, as Mono's collector would pin what the stack points at.
+        Dim caminho As Object = GetType(Content).GetMethod("fmod_getStream", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(conteudo, {som & "3.wav"})
+        GC.Collect()
+        For i As Integer = 1 To 100000
+            Dim lixo As New String("x"c, 40)
+        Next
+        Assert.Equal(som & "3.wav", Runtime.InteropServices.Marshal.PtrToStringAnsi(caminho))
     End Sub
 
     <Fact>
@@ -74,11 +82,16 @@ Public Class ContentTestes
         For i As Integer = 1 To 6
             menu.MenuItems(0).PerformClick()
         Next
+        ' The low word holds the left channel and the high word the right, each full at &HFFFF.
         Content.volume_actual(IntPtr.Zero, volume)
-        Assert.Equal(65535, volume)
+        Assert.Equal(&HFFFFFFFF, volume)
         menu.MenuItems(1).PerformClick()
         Content.volume_actual(IntPtr.Zero, volume)
-        Assert.Equal(65535 - 13107, volume)
+        Assert.Equal(&HCCCCCCCC, volume)
+        Content.volume_alterado(IntPtr.Zero, &HEA60EA60)
+        menu.MenuItems(0).PerformClick()
+        Content.volume_actual(IntPtr.Zero, volume)
+        Assert.Equal(&HFFFFFFFF, volume)
         conteudo.Menu.MenuItems(0).PerformClick()
     End Sub
 
