@@ -9,7 +9,7 @@ Public Class Mapa
     Private m_posy As Integer
     Private m_pontos As ArrayList
 
-    Private flag As Bitmap
+    Private m_imagem As Bitmap
     Private grafico As Graphics
     Private fonte As Font
     Private fonte_num As Font
@@ -50,7 +50,7 @@ Public Class Mapa
 
     Public ReadOnly Property Imagem() As Bitmap
         Get
-            Return flag
+            Return m_imagem
         End Get
     End Property
     Public Property Pontos() As Collections.ArrayList
@@ -88,8 +88,8 @@ Public Class Mapa
 
             mapa = New Bitmap(m_nomedomapa)
 
-            flag = mapa
-            grafico = System.Drawing.Graphics.FromImage(flag)
+            m_imagem = mapa
+            grafico = System.Drawing.Graphics.FromImage(m_imagem)
             pontos_mapa(info_mapa)
             botoes()
         End If
