@@ -257,7 +257,7 @@ Public Class Content
         End If
     End Sub
 
-    Private Sub PictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pctRefresh.Click
+    Private Sub pctRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pctRefresh.Click
         ' Reopens the current page's stream and plays it from the start.
         play_track()
     End Sub
