@@ -44,7 +44,6 @@ Public Class Content
         ' This runs after InitializeComponent, which creates MenuItem1. mensagens must hold at
         ' least 15 entries.
         MenuItem1.Text = mensagens.Item(14)
-        Dim p As Object = New ArrayList
 
     End Sub
 
@@ -74,7 +73,7 @@ Public Class Content
         ' in list order, index 2 gives id 3, so the next call shows the fourth page.
         elemento = c_content.Item(pag_actual)
         pag_actual = elemento.id
-        lblPaginas.Text = "" & pag_actual & "/" & num_paginas
+        lblPaginas.Text = pag_actual & "/" & num_paginas
         lblTitulo.Text = c_titulo
         lblTexto.Text = elemento.texto
         ' Releases the previous picture before the next one is loaded, so repeated paging does not
@@ -118,7 +117,7 @@ Public Class Content
         If Not imgAnterior Is Nothing Then imgAnterior.Dispose()
         If Not imgRefresh Is Nothing Then imgRefresh.Dispose()
 
-        If Not soundHandle = IntPtr.Zero Then soundHandle = IntPtr.Zero
+        soundHandle = IntPtr.Zero
 
         c_content = Nothing
         c_directoria = Nothing
@@ -204,12 +203,10 @@ Public Class Content
     End Function
 
     Private Sub stop_track()
-        Dim ret As Integer
-
         ' Both handles are cleared, so a second call does nothing.
         If soundHandle.ToInt32 > 0 Then
             fmod_Stop(soundHandle)
-            ret = Content.fmod_Close(soundHandle)
+            fmod_Close(soundHandle)
             soundHandle = IntPtr.Zero
             soundStream = IntPtr.Zero
         End If

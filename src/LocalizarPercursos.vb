@@ -21,7 +21,6 @@ Public Class LocalizarPercursos
     End Sub
 
     Public Sub ObterPasta()
-        Dim devs As New ArrayList
         Dim pasta As String
         pasta = Nome_SDCard()
         ' If no folder is found, c_Directoria keeps its previous value.

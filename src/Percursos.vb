@@ -80,7 +80,7 @@ Public Class Percursos
                     ' shifts.
                     For J = 0 To xNode.ChildNodes.Count - 1
                         xNodeInfo = xNode.ChildNodes(J)
-                        p_percurso.Add(xNodeInfo.InnerText.ToString)
+                        p_percurso.Add(xNodeInfo.InnerText)
                     Next
                 Next
             End If
